@@ -123,4 +123,23 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Walks the control tree depth-first and hooks only RadioButtons, at any depth; containers and
+    ''' other controls get no handlers. AddHandler does not skip handlers already added, so calling
+    ''' this twice on the same tree makes each event fire the handler twice.
+    ''' </summary>
+    Public Sub JK_Dodaj_Handler_MouseEnter_Leave1(_Control As Control)
+        For Each Kontrolka1 As Control In _Control.Controls
+            If TypeOf Kontrolka1 Is RadioButton Then
+                AddHandler Kontrolka1.MouseEnter, AddressOf JK_MouseEnter
+                AddHandler Kontrolka1.MouseLeave, AddressOf JK_MouseLeave
+            End If
+            ' Recursion is needed because the radio buttons sit inside panels and group boxes, not
+            ' directly on the control passed in.
+            If Kontrolka1.Controls.Count > 0 Then
+                JK_Dodaj_Handler_MouseEnter_Leave1(Kontrolka1)
+            End If
+        Next
+    End Sub
+
 End Class
