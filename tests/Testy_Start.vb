@@ -1,0 +1,71 @@
+''' <summary>
+''' The start behind the licence check, and the database functions on the stand-in.
+''' </summary>
+Public Class Testy_Start
+
+    <Fact>
+    Public Sub Program_startuje_z_baza_jako_wersja_demo()
+        W_UI(Sub()
+                 Using _Form As Form1 = Pokaz_Form1()
+                     Assert.Equal(True, _Form.Tag)
+                     Assert.True(Module_JK_Licencja._Czy_Wersja_Demo)
+                     Assert.Equal("Wersja demo.", _Form.TSSL_Status.Text)
+                 End Using
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Bez_bazy_Ustal_Connection_ustawia_Tag_False()
+        ' The program reads App.config once, so another application domain gets one with a closed port.
+        Dim _Konfiguracja As String = Plik("bez_bazy.config")
+        IO.File.WriteAllText(_Konfiguracja, IO.File.ReadAllText(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile).Replace("Port=55432", "Port=1"))
+        Dim _Domena As AppDomain = AppDomain.CreateDomain("Bez bazy", Nothing, New AppDomainSetup With {.ApplicationBase = Plik(""), .ConfigurationFile = _Konfiguracja})
+        Try
+            Dim _Start As Start_Bez_Bazy = _Domena.CreateInstanceAndUnwrap(GetType(Start_Bez_Bazy).Assembly.FullName, GetType(Start_Bez_Bazy).FullName)
+            Assert.StartsWith("False|Brak połączenia z bazą danych:", _Start.Ustal_Connection())
+        Finally
+            AppDomain.Unload(_Domena)
+        End Try
+    End Sub
+
+    ''' <summary>Ustal_Connection in the application domain without a database.</summary>
+    Public Class Start_Bez_Bazy
+        Inherits MarshalByRefObject
+
+        ''' <summary>The form's Tag and the message that the user was shown, split by '|'.</summary>
+        Public Function Ustal_Connection() As String
+            Dim _Wynik As String = ""
+            W_UI(Sub()
+                     Using _Form As New Form
+                         Dim _Komunikat As Func(Of String) = Odpowiedz_Komunikat("OK")
+                         Module_JK_Tabele.Ustal_Connection(_Form, True, "KB;KP", True)
+                         _Wynik = _Form.Tag & "|" & _Komunikat()
+                     End Using
+                 End Sub)
+            Return _Wynik
+        End Function
+
+    End Class
+
+    <Fact>
+    Public Sub Update_From_Inner_Join_zmienia_tylko_wybrane_wiersze()
+        Przywroc_Baze()
+        Dim _Zmienione As Integer = Module_JK_Tabele.Tabela_WykonajPolecenie("UPDATE CDN.TwrCeny SET TwC_Wartosc = 99" _
+            & " FROM CDN.TwrCeny INNER JOIN CDN.Towary ON CDN.TwrCeny.TwC_TwrID = CDN.Towary.Twr_TwrId" _
+            & " WHERE (CDN.Towary.Twr_Kod = 'GR-100') AND (CDN.TwrCeny.TwC_TwCNumer = 3)", False, 0)
+        Assert.Equal(1, _Zmienione)
+        Assert.Equal({"GR-100 2 15.0000", "GR-100 3 99.0000", "GR-200 2 30.0000", "GR-200 3 24.0000"},
+                     Kolumna("Twr_Kod || ' ' || TwC_TwCNumer || ' ' || TwC_Wartosc", "CDN.TwrCeny INNER JOIN CDN.Towary ON TwC_TwrID = Twr_TwrId",
+                             "Twr_Kod IN ('GR-100', 'GR-200') AND TwC_TwCNumer IN (2, 3)", "Twr_Kod, TwC_TwCNumer"))
+    End Sub
+
+    <Fact>
+    Public Sub Tabela_Insert_zwraca_nowy_Rab_RabId()
+        Przywroc_Baze()
+        Dim _Id As Integer = Module_JK_Tabele.Tabela_Insert("cdn.Rabaty", "Rab_DataOd, Rab_DataDo, Rab_Typ, Rab_TwrId, Rab_Rabat",
+                                                            "'1900-01-01', '2999-12-31', 8, 1, 4.5", "Rab_RabId", "Rab_RabId", False, 0)
+        Assert.Equal(5, _Id)
+        Assert.Equal({"4.50"}, Kolumna("Rab_Rabat", "cdn.Rabaty", "Rab_RabId = 5", ""))
+    End Sub
+
+End Class
