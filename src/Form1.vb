@@ -1,3 +1,4 @@
+Imports JK_Bibliotekax_4
 Imports JK_Bibliotekax_4.JK_Module1
 Imports JK_Bibliotekax_4.Module_JK_Tabele
 Imports JK_Bibliotekax_4.Module_JK_Licencja
@@ -121,6 +122,121 @@ Partial Public Class Form1
         End If
 
 
+    End Sub
+
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The value of each choice is the CDN.Towary column that the KOD column is matched against.
+        Dim _Kolumny_Towaru As New DataTable
+        _Kolumny_Towaru.Columns.Add("Opis")
+        _Kolumny_Towaru.Columns.Add("Kolumna")
+        _Kolumny_Towaru.Rows.Add("Kod towaru", "Twr_Kod")
+        _Kolumny_Towaru.Rows.Add("Numer katalogowy", "Twr_NumerKat")
+        ComboBox_Odszukaj.DisplayMember = "Opis"
+        ComboBox_Odszukaj.ValueMember = "Kolumna"
+        ComboBox_Odszukaj.DataSource = _Kolumny_Towaru
+
+        _Przedrostek_Waluty = MyApp_Par_Dodatkowe.Wartosc("Przedrostek nazwy kolumny zawierającej kod waluty (np. WAL_Detaliczna dla ceny Detalicznej lub W_hurtowa 1 dla ceny hurtowa 1)")
+        JK_Dodaj_Handler_MouseEnter_Leave1(Me)
+    End Sub
+
+    Private Sub Button_Wczytaj_Click(sender As Object, e As EventArgs) Handles Button_Wczytaj.Click
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            Wczytaj_Excel(OpenFileDialog1.FileName)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Reads the sheet that the mode names ("Nazwa arkusza z cenami" / "z rabatami") of an .xlsx or
+    ''' .xls file, its first row as the column names, and shows it. A missing sheet or an unreadable
+    ''' file is said and leaves the grid as it was.
+    ''' </summary>
+    Friend Sub Wczytaj_Excel(_Plik As String)
+        Dim _Arkusz As String = MyApp_Par_Dodatkowe.Wartosc(If(RB_Ceny.Checked, "Nazwa arkusza z cenami", "Nazwa arkusza z rabatami"))
+        Dim _Tabela As New DataTable
+        Try
+            Using _Strumien As IO.Stream = IO.File.Open(_Plik, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite),
+                  _Czytnik As ExcelDataReader.IExcelDataReader = ExcelDataReader.ExcelReaderFactory.CreateReader(_Strumien)
+                Do Until _Czytnik.Name = _Arkusz
+                    If Not _Czytnik.NextResult() Then
+                        Blad_Wczytania("Brak arkusza """ & _Arkusz & """ w pliku " & _Plik & ".")
+                        Return
+                    End If
+                Loop
+                If _Czytnik.Read() Then
+                    For i As Integer = 0 To _Czytnik.FieldCount - 1
+                        _Tabela.Columns.Add(JK_Null(_Czytnik.GetValue(i), "").ToString.Trim, GetType(Object))
+                    Next
+                    Do While _Czytnik.Read()
+                        Dim _Wiersz As DataRow = _Tabela.Rows.Add()
+                        For i As Integer = 0 To _Tabela.Columns.Count - 1
+                            _Wiersz(i) = JK_Null(_Czytnik.GetValue(i), DBNull.Value)
+                        Next
+                    Loop
+                End If
+            End Using
+        Catch ex As Exception
+            Blad_Wczytania("Nie można odczytać pliku " & _Plik & ":|" & ex.Message)
+            Return
+        End Try
+        Pokaz_Dane(_Tabela)
+    End Sub
+
+    ''' <summary>
+    ''' Puts the loaded table into DataTable_CENY and the grid. Its columns are renamed by the mode's
+    ''' "Konwersja nazw kolumn" pairs ("from;to#"), the KOD column becomes "__Kod__" and, for
+    ''' discounts, the GR_KNT column "GR_KNT". For prices each column named as a price definition, or
+    ''' as the currency prefix and a price definition, is tagged with its DfC_Lp; any other column
+    ''' gets a red header (Zapisz_XLS skips it) and is hidden unless the other columns are shown.
+    ''' </summary>
+    Private Sub Pokaz_Dane(_Tabela As DataTable)
+        For Each _Para As String In MyApp_Par_Dodatkowe.Wartosc(If(RB_Ceny.Checked, "Konwersja nazw kolumn z cenami", "Konwersja nazw kolumn z rabatami")).Split("#"c)
+            Dim _Nazwy As String() = _Para.Split(";"c)
+            If _Nazwy.Length = 2 AndAlso _Tabela.Columns.Contains(_Nazwy(0)) Then
+                _Tabela.Columns(_Nazwy(0)).ColumnName = _Nazwy(1)
+            End If
+        Next
+        If _Tabela.Columns.Contains(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'KOD'")) Then
+            _Tabela.Columns(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'KOD'")).ColumnName = "__Kod__"
+        End If
+        If RB_Rabaty.Checked AndAlso _Tabela.Columns.Contains(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'GR_KNT'")) Then
+            _Tabela.Columns(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'GR_KNT'")).ColumnName = "GR_KNT"
+        End If
+
+        DataTable_CENY = _Tabela
+        DataGridView1.DataSource = DataTable_CENY
+
+        If RB_Ceny.Checked Then
+            Dim _Definicje_Cen As DataTable = Tabela_Select("DfC_Lp, DfC_Nazwa", "CDN.DefCeny", "", "", False, 0)
+            For Each _Column As DataGridViewColumn In DataGridView1.Columns
+                If _Column.Name <> "__Kod__" Then
+                    Dim _Nazwa As String = _Column.Name.Trim.ToUpper
+                    Dim _Cena As DataRow = _Definicje_Cen.Rows.Cast(Of DataRow).FirstOrDefault(Function(d) d("DfC_Nazwa").ToString.Trim.ToUpper = _Nazwa)
+                    If _Cena Is Nothing AndAlso _Przedrostek_Waluty <> "" AndAlso _Nazwa.StartsWith(_Przedrostek_Waluty.ToUpper) Then
+                        _Cena = _Definicje_Cen.Rows.Cast(Of DataRow).FirstOrDefault(Function(d) d("DfC_Nazwa").ToString.Trim.ToUpper = _Nazwa.Substring(_Przedrostek_Waluty.Length))
+                    End If
+                    If _Cena IsNot Nothing Then
+                        _Column.Tag = _Cena("DfC_Lp")
+                    Else
+                        _Column.HeaderCell.Style.BackColor = Color.Red
+                        _Column.Visible = MyApp_Par_Dodatkowe.Wartosc("Czy pokazywać pozostałe kolumny <Tak/Nie>") <> "Nie"
+                    End If
+                End If
+            Next
+        End If
+
+        Label1.Visible = DataTable_CENY.Rows.Count = 0
+        Button_Zapisz.Enabled = True
+        TSL_Status_Ustaw_Ikone(My.Resources.Resources.META_ZIELONA_16x16, "Wczytano pozycji: " & DataTable_CENY.Rows.Count & ".", False, False)
+    End Sub
+
+    ''' <summary>
+    ''' Says why nothing was loaded: a message, the status window and the bottom strip.
+    ''' </summary>
+    Private Sub Blad_Wczytania(_Opis As String)
+        Form_Status_Dodaj_Opis("#C" & _Opis, False, "", False, False)
+        TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, _Opis, False, False)
+        JK_Komunikat(JK_Funkcje_Graficzne._Tlo.Brak, JK_Funkcje_Graficzne._Ikona.Uwaga, "Uwaga", _Opis, "", JK_Funkcje_Graficzne._Button_Ikona.OK, "", JK_Funkcje_Graficzne._Button_Ikona.Brak,
+                     True, -1, DialogResult.OK, -1, "", JK_Funkcje_Graficzne._Button_Ikona.Brak, Nothing)
     End Sub
 
     ''' <summary>

@@ -39,18 +39,40 @@ Public Module Pomocnicze
     End Sub
 
     ''' <summary>
-    ''' Once a window of type T is open, hands it to the action (for a modal window shown next).
+    ''' Once a window of type T (that _Warunek accepts) is open, hands it to the action: for a modal
+    ''' window shown next.
     ''' </summary>
-    Public Sub Gdy_Otwarte(Of T As Form)(_Akcja As Action(Of T))
+    Public Sub Gdy_Otwarte(Of T As Form)(_Akcja As Action(Of T), Optional _Warunek As Func(Of T, Boolean) = Nothing)
         Dim _Zegar As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler _Zegar.Tick, Sub()
-                                    Dim _Okno As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                                    Dim _Okno As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (_Warunek Is Nothing OrElse _Warunek(f)))
                                     If _Okno IsNot Nothing Then
                                         _Zegar.Dispose()
                                         _Akcja(_Okno)
                                     End If
                                 End Sub
         _Zegar.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next file dialog (Mono's own window) with the file, as a user types it in.
+    ''' </summary>
+    Public Sub Odpowiedz_Oknu_Pliku(_Plik As String)
+        Gdy_Otwarte(Of Form)(Sub(o)
+                                 Dim _Kontrolki As New List(Of Control) From {o}
+                                 For i As Integer = 0 To Integer.MaxValue
+                                     If i = _Kontrolki.Count Then Exit For
+                                     _Kontrolki.AddRange(_Kontrolki(i).Controls.Cast(Of Control))
+                                 Next
+                                 _Kontrolki.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = _Plik
+                                 CType(o.AcceptButton, Button).PerformClick()
+                             End Sub, Function(o) o.GetType.Namespace = "System.Windows.Forms" AndAlso o.AcceptButton IsNot Nothing)
+    End Sub
+
+    ''' <summary>Loads a workbook of tests/dane through "Wczytaj plik" and its file dialog.</summary>
+    Public Sub Wczytaj(_Form As Form1, _Plik As String)
+        Odpowiedz_Oknu_Pliku(Plik(IO.Path.Combine("dane", _Plik)))
+        _Form.Button_Wczytaj.PerformClick()
     End Sub
 
     ''' <summary>
