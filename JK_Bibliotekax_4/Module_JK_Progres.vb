@@ -26,8 +26,12 @@ Public Module Module_JK_Progres
         _Progres.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' Hides the bar and takes it off its form, so that it outlives the form.
+    ''' </summary>
     Public Sub JK_Progres_Ukryj(_Progres As JK_Progress)
         _Progres.Visible = False
+        _Progres.Parent?.Controls.Remove(_Progres)
     End Sub
 
     ''' <summary>

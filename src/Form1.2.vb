@@ -447,7 +447,7 @@ Partial Public Class Form1
                                                                 'Przechodzę do kolumn
                                                                 'Aktualizuję tylko dla grupy ze stawkami , poruszam tylko jedną kolumne
 
-                                                                JK_Bibliotekax_4.Module_JK_Tabele.Tabela_WykonajPolecenie("UPDATE CDN.TwrCeny SET TwC_Wartosc = TwC_Wartosc * (1 + (" & Replace(_dgv.Rows(iW).Cells("Column3").Value.ToString, ",", ".") & "/100))" _
+                                                                JK_Bibliotekax_4.Module_JK_Tabele.Tabela_WykonajPolecenie("UPDATE CDN.TwrCeny SET TwC_Wartosc = TwC_Wartosc * (1 + (" & Replace(_dgv.Rows(iW).Cells("Column3").Value.ToString.Replace("%", ""), ",", ".") & "/100))" _
                                                                                                                          & " FROM CDN.TwrCeny INNER JOIN CDN.Towary ON CDN.TwrCeny.TwC_TwrID = CDN.Towary.Twr_TwrId" _
                                                                                                                          & " WHERE (CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do & ") AND (CDN.TwrCeny.TwC_TwCNumer = " & _Column.Tag & ")", False, 0)
 

@@ -59,7 +59,7 @@ Partial Public Class Form1
                     ElseIf RB__2.Checked Then
                         'Rabaty kontrahentów:
                         '-Wtedy odszukaj rabaty, dla których Rab_Typ = 2 oraz PodmiotiD  Knt_kntID = wartości z nagłówka zgodnie z filtrami opisanymi dla RB__2 xprimm
-                        tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "")), "", False, 0)
+                        tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "") & "'"), "", False, 0)
 
                         If tabela.Rows.Count > 0 Then
                             If Tabela_WykonajPolecenie("delete from cdn.rabaty where Rab_Typ = 2 and Rab_TwrId is null and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & tabela.Rows(0)("knt_kntID") & " and Rab_Waluta = '' ", False, 0) Then
@@ -147,7 +147,7 @@ Partial Public Class Form1
                         If tabela.Rows.Count > 0 Then
                             Dim IdGrupyTowarow As Integer = tabela.Rows(0)("TwG_GIDNumer")
 
-                            tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "")), "", False, 0)
+                            tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "") & "'"), "", False, 0)
 
                             If tabela.Rows.Count > 0 Then
                                 If Tabela_WykonajPolecenie("delete from cdn.rabaty where Rab_Typ = 5 and Rab_TwrId = " & IdGrupyTowarow & " and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & tabela.Rows(0)("Knt_KntID") & " and Rab_Waluta = '' ", False, 0) Then
@@ -170,7 +170,7 @@ Partial Public Class Form1
                         '-wtedy odszukaj rabaty dla których  Rab_Typ = 6 oraz  Rab_TwrId =Twr_TwrID orazRab_PodmiotId :=Knt_kntID 
 
                         'wczytuję KONTRAHENTA z nagłówka Excela
-                        tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "")), "", False, 0)
+                        tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "") & "'"), "", False, 0)
 
                         If tabela.Rows.Count > 0 Then
                             Dim IdGrupyKontrahenta As Integer = tabela.Rows(0)("knt_kntID")
@@ -265,7 +265,7 @@ Partial Public Class Form1
                         tabela = Tabela_Select("Twr_TwrID", "CDN.Towary", "(CDN.Towary." & Zakres & " = '" & row.Cells("__Kod__").Value.ToString.Replace("'", "") & "')", "", False, 0)
                         If tabela.Rows.Count > 0 Then
                             Dim IdTowaru As Integer = tabela.Rows(0)("Twr_TwrID")
-                            tabela = Tabela_Select("Knt_KntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "") & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "")), "", False, 0)
+                            tabela = Tabela_Select("Knt_KntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "") & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "") & "'"), "", False, 0)
                             If tabela.Rows.Count > 0 Then
                                 If Tabela_WykonajPolecenie("delete from cdn.rabaty where Rab_Typ = 13 and Rab_TwrId = " & IdTowaru & " and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & tabela.Rows(0)("Knt_KntID") & " and Rab_Waluta = '" & row.Cells("Waluta").Value.ToString.Trim.Replace("'", "''") & "' ", False, 0) Then
                                     Call Koloruj_Cele(row)

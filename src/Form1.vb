@@ -146,6 +146,22 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' Imports the grid: prices, after the additional actions window when the parameter asks for
+    ''' it (nothing is imported when that window is closed without "Zapisz"), or discounts.
+    ''' </summary>
+    Private Sub Button_Zapisz_Click(sender As Object, e As EventArgs) Handles Button_Zapisz.Click
+        Dim _Dzialania_Dodatkowe As Boolean = RB_Ceny.Checked AndAlso MyApp_Par_Dodatkowe.Wartosc("Czy używać działań dodatkowych na importowanych cenach") = "Tak"
+        If _Dzialania_Dodatkowe AndAlso form_Dzialania_Dodatkowe.ShowDialog() <> DialogResult.OK Then
+            Return
+        End If
+        JK_Progres_Pokaz_Center_Control(Me, JK_Progres, DataGridView1)
+        JK_Powiedz(True)
+        Zapisz_XLS(_Dzialania_Dodatkowe, form_Dzialania_Dodatkowe.DataGridView1)
+        JK_Powiedz(False)
+        JK_Progres_Ukryj(JK_Progres)
+    End Sub
+
+    ''' <summary>
     ''' Reads the sheet that the mode names ("Nazwa arkusza z cenami" / "z rabatami") of an .xlsx or
     ''' .xls file, its first row as the column names, and shows it. A missing sheet or an unreadable
     ''' file is said and leaves the grid as it was.
