@@ -140,7 +140,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button_Wczytaj_Click(sender As Object, e As EventArgs) Handles Button_Wczytaj.Click
-        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+        If MyApp_Par_Dodatkowe.Wartosc("Format danych wejściowych") = "API Grodno" Then
+            Wczytaj_Grodno()
+        ElseIf OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             Wczytaj_Excel(OpenFileDialog1.FileName)
         End If
     End Sub
@@ -194,6 +196,41 @@ Partial Public Class Form1
             Blad_Wczytania("Nie można odczytać pliku " & _Plik & ":|" & ex.Message)
             Return
         End Try
+        Pokaz_Dane(_Tabela)
+    End Sub
+
+    ''' <summary>
+    ''' Downloads Grodno's price list from "Adres API" with "Login API" and "Hasło API" and shows it:
+    ''' the product key that "Kolumna identyfikująca towar" names becomes __Kod__, the price goes
+    ''' into the column named by "Nazwa ceny w Optimie"; with "Pobieraj tylko ceny dostępnych
+    ''' towarów" only goods in stock come. A wrong login or an unreachable address is said and
+    ''' leaves the grid as it was.
+    ''' </summary>
+    Private Sub Wczytaj_Grodno()
+        Dim _Adres As String = MyApp_Par_Dodatkowe.Wartosc("Adres API")
+        Dim _Cennik As New DataSet
+        Try
+            Using _Klient As New Net.WebClient With {.Encoding = System.Text.Encoding.UTF8,
+                                                     .Credentials = New Net.NetworkCredential(MyApp_Par_Dodatkowe.Wartosc("Login API"), MyApp_Par_Dodatkowe.Wartosc("Hasło API"))}
+                _Cennik.ReadXml(New IO.StringReader(_Klient.DownloadString(_Adres)))
+            End Using
+        Catch ex As Exception
+            Blad_Wczytania("Nie można pobrać cennika z " & _Adres & ":|" & ex.Message)
+            Return
+        End Try
+
+        Dim _Klucz As String = If(MyApp_Par_Dodatkowe.Wartosc("Kolumna identyfikująca towar") = "Nr katalogowy", "nr_katalogowy", "symbol")
+        Dim _Tylko_Dostepne As Boolean = MyApp_Par_Dodatkowe.Wartosc("Pobieraj tylko ceny dostępnych towarów") = "Tak"
+        Dim _Tabela As New DataTable
+        _Tabela.Columns.Add("__Kod__", GetType(Object))
+        _Tabela.Columns.Add(MyApp_Par_Dodatkowe.Wartosc("Nazwa ceny w Optimie"), GetType(Object))
+        If _Cennik.Tables.Contains("produkt") Then
+            For Each _Produkt As DataRow In _Cennik.Tables("produkt").Rows
+                If Not _Tylko_Dostepne OrElse Decimal.Parse(_Produkt("dostepnosc"), Globalization.CultureInfo.InvariantCulture) > 0 Then
+                    _Tabela.Rows.Add(_Produkt(_Klucz), Decimal.Parse(_Produkt("cena"), Globalization.CultureInfo.InvariantCulture))
+                End If
+            Next
+        End If
         Pokaz_Dane(_Tabela)
     End Sub
 
