@@ -23,6 +23,8 @@ Public Class JK_Form_Status
         _Podzial.Panel1.Controls.Add(TV_Status)
         _Podzial.Panel2.Controls.Add(RTB_Opis)
         Controls.Add(_Podzial)
+        ' The description box gets its window now: Mono drops the colours of text written before.
+        Dim _Okno_Opisu As IntPtr = RTB_Opis.Handle
         _Aktywny = Me
     End Sub
 
@@ -65,10 +67,12 @@ Public Module Module_Form_Status
             _Opis = _Opis.Substring(2)
         End If
         With _Okno.RTB_Opis
-            .SelectionStart = .TextLength
+            Dim _Poczatek As Integer = .TextLength
+            .AppendText(_Przedrostek & _Opis.Replace("|", vbLf) & vbLf)
+            .Select(_Poczatek, .TextLength - _Poczatek)
             .SelectionColor = _Kolor
             .SelectionFont = New Font(.Font, If(_Pogrubienie, FontStyle.Bold, FontStyle.Regular))
-            .AppendText(_Przedrostek & _Opis.Replace("|", vbLf) & vbLf)
+            .Select(.TextLength, 0)
         End With
         If _Do_Logu Then
             LOG_Zapisz_do_LOGu(_Opis, "", "Ścieżka do plików LOG")
@@ -83,8 +87,8 @@ End Module
 Public Module Module_Form_StatusTree
 
     ''' <summary>
-    ''' Adds a node to the status tree, _Poziom levels down along the last nodes (as deep as the tree
-    ''' goes), at _Indeks among its siblings (-1: last). Error nodes are red, warnings orange; _Tlo
+    ''' Adds a node to the status tree under the last node of a lower _Poziom (at the root where
+    ''' none is), at _Indeks among its siblings (-1: last). Error nodes are red, warnings orange; _Tlo
     ''' colours the background, _Zaznacz selects the node, and its parents above _Poziom_Rozwiniecia
     ''' open.
     ''' </summary>
@@ -99,10 +103,10 @@ Public Module Module_Form_StatusTree
         End If
 
         Dim _Galezie As TreeNodeCollection = _Drzewo.Nodes
-        For _Glebokosc As Integer = 1 To _Poziom
-            If _Galezie.Count = 0 Then Exit For
+        Do While _Galezie.Count > 0 AndAlso _Galezie(_Galezie.Count - 1).Tag < _Poziom
             _Galezie = _Galezie(_Galezie.Count - 1).Nodes
-        Next
+        Loop
+        _Wezel.Tag = _Poziom
         If _Indeks < 0 OrElse _Indeks > _Galezie.Count Then
             _Galezie.Add(_Wezel)
         Else

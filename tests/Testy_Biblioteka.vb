@@ -49,10 +49,11 @@ Public Class Testy_Biblioteka
                      Dim _Drzewo As TreeView = _Status.TV_Status
                      Form_StatusTree_Opis_AddNew(0, "Rozpoczynam", 0, -1, 17, False, 0, 0)
                      Form_StatusTree_Opis_AddNew(1, "Brak towaru: X", 4, -1, 20, False, 1, 2)
+                     Form_StatusTree_Opis_AddNew(2, "Nie znalazłem towaru: Y", 4, -1, 20, False, 2, 2)
                      Dim _Wezel As TreeNode = _Drzewo.Nodes(_Drzewo.Nodes.Count - 1)
                      Assert.Equal("Rozpoczynam", _Wezel.Text)
-                     Assert.Equal("Brak towaru: X", _Wezel.Nodes(0).Text)
-                     Assert.Equal(Color.Red, _Wezel.Nodes(0).ForeColor)
+                     Assert.Equal({"Brak towaru: X", "Nie znalazłem towaru: Y"}, _Wezel.Nodes.Cast(Of TreeNode).Select(Function(w) w.Text))
+                     Assert.Equal({Color.Red, Color.Orange}, _Wezel.Nodes.Cast(Of TreeNode).Select(Function(w) w.ForeColor))
 
                      TSL_Status_Ustaw_Ikone(New Bitmap(16, 16), "Koniec aktualizacji.|Bez błędów", False, False)
                      Assert.Equal("Koniec aktualizacji. Bez błędów", _Form.TSSL_Status.Text)
