@@ -11,12 +11,11 @@ Public Class Testy_Biblioteka
                  Using _Form As Form1 = Pokaz_Form1()
                      Dim _Wartosci_Listy As String() = Nothing
                      Gdy_Otwarte(Of JK_Form_Opcje)(Sub(o)
-                                                        Dim _Tabela As DataGridView = o.TC_Grupy.TabPages.Cast(Of TabPage).First(Function(t) t.Text = "Import cen").Controls(0)
-                                                        Dim _Wiersze = _Tabela.Rows.Cast(Of DataGridViewRow)
-                                                        _Wiersze.First(Function(w) w.Cells(0).Value = "Nazwa arkusza z cenami").Cells(1).Value = "Cennik 2027"
-                                                        Dim _Lista As DataGridViewComboBoxCell = _Wiersze.First(Function(w) w.Cells(0).Value = "Czy używać działań dodatkowych na importowanych cenach").Cells(1)
+                                                        Dim _Edytory = o.TC_Grupy.TabPages.Cast(Of TabPage).First(Function(t) t.Text = "Import cen").Controls(0).Controls.Cast(Of Control)
+                                                        _Edytory.First(Function(c) c.Tag = "Nazwa arkusza z cenami").Text = "Cennik 2027"
+                                                        Dim _Lista As ComboBox = _Edytory.First(Function(c) c.Tag = "Czy używać działań dodatkowych na importowanych cenach")
                                                         _Wartosci_Listy = _Lista.Items.Cast(Of String).ToArray
-                                                        _Lista.Value = "Tak"
+                                                        _Lista.SelectedItem = "Tak"
                                                         o.Button_Zapisz.PerformClick()
                                                     End Sub)
                      _Form.TSSL_Parametry.PerformClick()
