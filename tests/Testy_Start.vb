@@ -42,6 +42,7 @@ Public Class Testy_Start
                          _Wynik = _Form.Tag & "|" & _Komunikat()
                      End Using
                  End Sub)
+            W_UI(AddressOf Application.ExitThread)
             Return _Wynik
         End Function
 
