@@ -31,7 +31,7 @@ Public Class JK_Form_Status
     ''' <summary>
     ''' The window that the status functions write into; made when the program has none.
     ''' </summary>
-    Public Shared ReadOnly Property Aktywny As JK_Form_Status
+    Friend Shared ReadOnly Property Aktywny As JK_Form_Status
         Get
             If _Aktywny Is Nothing OrElse _Aktywny.IsDisposed Then
                 _Aktywny = New JK_Form_Status

@@ -24,7 +24,7 @@ Namespace JK_Struktury
 
         End Class
 
-        Public ReadOnly Lista As New List(Of Par_Dodatkowy)
+        Friend ReadOnly Lista As New List(Of Par_Dodatkowy)
 
         ''' <summary>The registry key (under the user's Software\JK) that keeps the values.</summary>
         Private ReadOnly _Klucz As String = Application.ProductName & "\Parametry"

@@ -168,7 +168,7 @@ Partial Public Class Form1
     ''' .xls file, its first row as the column names, and shows it. A missing sheet or an unreadable
     ''' file is said and leaves the grid as it was.
     ''' </summary>
-    Friend Sub Wczytaj_Excel(_Plik As String)
+    Private Sub Wczytaj_Excel(_Plik As String)
         Dim _Arkusz As String = MyApp_Par_Dodatkowe.Wartosc(If(RB_Ceny.Checked, "Nazwa arkusza z cenami", "Nazwa arkusza z rabatami"))
         Dim _Tabela As New DataTable
         Try
