@@ -248,11 +248,13 @@ Partial Public Class Form1
                 _Tabela.Columns(_Nazwy(0)).ColumnName = _Nazwy(1)
             End If
         Next
-        If _Tabela.Columns.Contains(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'KOD'")) Then
-            _Tabela.Columns(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'KOD'")).ColumnName = "__Kod__"
+        Dim _Kolumna_Kod As String = MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'KOD'")
+        If _Tabela.Columns.Contains(_Kolumna_Kod) Then
+            _Tabela.Columns(_Kolumna_Kod).ColumnName = "__Kod__"
         End If
-        If RB_Rabaty.Checked AndAlso _Tabela.Columns.Contains(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'GR_KNT'")) Then
-            _Tabela.Columns(MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'GR_KNT'")).ColumnName = "GR_KNT"
+        Dim _Kolumna_Gr_Knt As String = MyApp_Par_Dodatkowe.Wartosc("Nazwa kolumny 'GR_KNT'")
+        If RB_Rabaty.Checked AndAlso _Tabela.Columns.Contains(_Kolumna_Gr_Knt) Then
+            _Tabela.Columns(_Kolumna_Gr_Knt).ColumnName = "GR_KNT"
         End If
 
         DataTable_CENY = _Tabela
@@ -260,6 +262,7 @@ Partial Public Class Form1
 
         If RB_Ceny.Checked Then
             Dim _Definicje_Cen As DataTable = Tabela_Select("DfC_Lp, DfC_Nazwa", "CDN.DefCeny", "", "", False, 0)
+            Dim _Pokazuj_Pozostale As Boolean = MyApp_Par_Dodatkowe.Wartosc("Czy pokazywać pozostałe kolumny <Tak/Nie>") <> "Nie"
             For Each _Column As DataGridViewColumn In DataGridView1.Columns
                 If _Column.Name <> "__Kod__" Then
                     Dim _Nazwa As String = _Column.Name.Trim.ToUpper
@@ -271,7 +274,7 @@ Partial Public Class Form1
                         _Column.Tag = _Cena("DfC_Lp")
                     Else
                         _Column.HeaderCell.Style.BackColor = Color.Red
-                        _Column.Visible = MyApp_Par_Dodatkowe.Wartosc("Czy pokazywać pozostałe kolumny <Tak/Nie>") <> "Nie"
+                        _Column.Visible = _Pokazuj_Pozostale
                     End If
                 End If
             Next
