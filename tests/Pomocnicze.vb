@@ -29,10 +29,21 @@ Public Module Pomocnicze
         End If
         Dim _Blad As ExceptionDispatchInfo = Nothing
         _Watek_UI.Invoke(New MethodInvoker(Sub()
+                                               ' A modal window that no test answers (a job that failed) is closed after
+                                               ' 30 s, so the test fails on its assertions instead of hanging.
+                                               Dim _Straz As New Windows.Forms.Timer With {.Interval = 30000}
+                                               AddHandler _Straz.Tick, Sub()
+                                                                           For Each _Okno As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                                                               _Okno.Close()
+                                                                           Next
+                                                                       End Sub
+                                               _Straz.Start()
                                                Try
                                                    _Akcja()
                                                Catch ex As Exception
                                                    _Blad = ExceptionDispatchInfo.Capture(ex)
+                                               Finally
+                                                   _Straz.Dispose()
                                                End Try
                                            End Sub))
         _Blad?.Throw()
