@@ -153,6 +153,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Button_Zapisz_Click(sender As Object, e As EventArgs) Handles Button_Zapisz.Click
         Dim _Dzialania_Dodatkowe As Boolean = RB_Ceny.Checked AndAlso MyApp_Par_Dodatkowe.Wartosc("Czy używać działań dodatkowych na importowanych cenach") = "Tak"
+        ' Mono's ShowDialog keeps the result of the window's last showing: without "Zapisz" it is not OK.
+        form_Dzialania_Dodatkowe.DialogResult = DialogResult.None
         If _Dzialania_Dodatkowe AndAlso form_Dzialania_Dodatkowe.ShowDialog() <> DialogResult.OK Then
             Return
         End If

@@ -67,9 +67,16 @@ Public Class Testy_Import
                                            End Sub)
                      _Form.Button_Zapisz.PerformClick()
                      Assert.Equal({"Zakupu,Detaliczna,Hurtowa 1,Hurtowa 2,Nowa cena", "PLN,EUR,USD"}, _Listy)
+                     Assert.Equal({"GR-100 2 20.3500 85.00 45.95 EUR", "GR-100 3 13.2000 32.00 24.24 PLN"}, Ceny("Twr_Kod = 'GR-100' AND TwC_TwCNumer IN (2, 3)"))
+
+                     ' The second time the window is closed with its close box, without "Zapisz": nothing is imported.
+                     Przywroc_Baze()
+                     Dim _Przed As String() = Ceny("")
+                     Gdy_Otwarte(Of Form2)(Sub(f) f.Close())
+                     _Form.Button_Zapisz.PerformClick()
+                     Assert.Equal(_Przed, Ceny(""))
                  End Using
              End Sub)
-        Assert.Equal({"GR-100 2 20.3500 85.00 45.95 EUR", "GR-100 3 13.2000 32.00 24.24 PLN"}, Ceny("Twr_Kod = 'GR-100' AND TwC_TwCNumer IN (2, 3)"))
     End Sub
 
     <Fact>
