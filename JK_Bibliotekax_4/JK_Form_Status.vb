@@ -25,6 +25,8 @@ Public Class JK_Form_Status
         Controls.Add(_Podzial)
         ' The description box gets its window now: Mono drops the colours of text written before.
         Dim _Okno_Opisu As IntPtr = RTB_Opis.Handle
+        ' What was written before this window (at the start, before the program made its own) stays.
+        If _Aktywny IsNot Nothing AndAlso Not _Aktywny.IsDisposed Then RTB_Opis.Rtf = _Aktywny.RTB_Opis.Rtf
         _Aktywny = Me
     End Sub
 

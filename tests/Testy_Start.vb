@@ -15,6 +15,42 @@ Public Class Testy_Start
     End Sub
 
     <Fact>
+    Public Sub Okno_statusu_z_paska_po_starcie_ma_linie_wersji_demo()
+        ' Another application domain starts as the program does: the program's _Status is not made yet.
+        Dim _Domena As AppDomain = AppDomain.CreateDomain("Start", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            Dim _Start As Start_Programu = _Domena.CreateInstanceAndUnwrap(GetType(Start_Programu).Assembly.FullName, GetType(Start_Programu).FullName)
+            Assert.StartsWith("Brak licencji: wersja demo", _Start.Okno_Statusu())
+        Finally
+            AppDomain.Unload(_Domena)
+        End Try
+    End Sub
+
+    ''' <summary>The program's start in that application domain.</summary>
+    Public Class Start_Programu
+        Inherits MarshalByRefObject
+
+        ''' <summary>
+        ''' The description of the status window that a click on the bottom strip opens. Mono makes a
+        ''' module's fields when it compiles a method that reads one, so no code here names _Status.
+        ''' </summary>
+        Public Function Okno_Statusu() As String
+            Dim _Wynik As String = ""
+            W_UI(Sub()
+                     Using _Form As Form1 = Pokaz_Form1()
+                         _Form.TSSL_Status.PerformClick()
+                         Dim _Okno As JK_Form_Status = Application.OpenForms.OfType(Of JK_Form_Status).Single
+                         _Wynik = _Okno.RTB_Opis.Text
+                         _Okno.Hide()
+                     End Using
+                 End Sub)
+            W_UI(AddressOf Application.ExitThread)
+            Return _Wynik
+        End Function
+
+    End Class
+
+    <Fact>
     Public Sub Bez_bazy_Ustal_Connection_ustawia_Tag_False()
         ' The program reads App.config once, so another application domain gets one with a closed port.
         Dim _Konfiguracja As String = Plik("bez_bazy.config")
