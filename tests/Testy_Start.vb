@@ -17,69 +17,62 @@ Public Class Testy_Start
     <Fact>
     Public Sub Okno_statusu_z_paska_po_starcie_ma_linie_wersji_demo()
         ' Another application domain starts as the program does: the program's _Status is not made yet.
-        Dim _Domena As AppDomain = AppDomain.CreateDomain("Start", Nothing, AppDomain.CurrentDomain.SetupInformation)
-        Try
-            Dim _Start As Start_Programu = _Domena.CreateInstanceAndUnwrap(GetType(Start_Programu).Assembly.FullName, GetType(Start_Programu).FullName)
-            Assert.StartsWith("Brak licencji: wersja demo", _Start.Okno_Statusu())
-        Finally
-            AppDomain.Unload(_Domena)
-        End Try
+        Assert.StartsWith("Brak licencji: wersja demo", W_Domenie(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile, Function(s) s.Okno_Statusu()))
     End Sub
-
-    ''' <summary>The program's start in that application domain.</summary>
-    Public Class Start_Programu
-        Inherits MarshalByRefObject
-
-        ''' <summary>
-        ''' The description of the status window that a click on the bottom strip opens. Mono makes a
-        ''' module's fields when it compiles a method that reads one, so no code here names _Status.
-        ''' </summary>
-        Public Function Okno_Statusu() As String
-            Dim _Wynik As String = ""
-            W_UI(Sub()
-                     Using _Form As Form1 = Pokaz_Form1()
-                         _Form.TSSL_Status.PerformClick()
-                         Dim _Okno As JK_Form_Status = Application.OpenForms.OfType(Of JK_Form_Status).Single
-                         _Wynik = _Okno.RTB_Opis.Text
-                         _Okno.Hide()
-                     End Using
-                 End Sub)
-            W_UI(AddressOf Application.ExitThread)
-            Return _Wynik
-        End Function
-
-    End Class
 
     <Fact>
     Public Sub Bez_bazy_Ustal_Connection_ustawia_Tag_False()
         ' The program reads App.config once, so another application domain gets one with a closed port.
         Dim _Konfiguracja As String = Plik("bez_bazy.config")
         IO.File.WriteAllText(_Konfiguracja, IO.File.ReadAllText(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile).Replace("Port=55432", "Port=1"))
-        Dim _Domena As AppDomain = AppDomain.CreateDomain("Bez bazy", Nothing, New AppDomainSetup With {.ApplicationBase = Plik(""), .ConfigurationFile = _Konfiguracja})
+        Assert.StartsWith("False|Brak połączenia z bazą danych:", W_Domenie(_Konfiguracja, Function(s) s.Ustal_Connection()))
+    End Sub
+
+    ''' <summary>Calls a start of Start_W_Domenie in a new application domain with that configuration file.</summary>
+    Private Shared Function W_Domenie(_Konfiguracja As String, _Start As Func(Of Start_W_Domenie, String)) As String
+        Dim _Domena As AppDomain = AppDomain.CreateDomain("Start", Nothing, New AppDomainSetup With {.ApplicationBase = Plik(""), .ConfigurationFile = _Konfiguracja})
         Try
-            Dim _Start As Start_Bez_Bazy = _Domena.CreateInstanceAndUnwrap(GetType(Start_Bez_Bazy).Assembly.FullName, GetType(Start_Bez_Bazy).FullName)
-            Assert.StartsWith("False|Brak połączenia z bazą danych:", _Start.Ustal_Connection())
+            Return _Start(_Domena.CreateInstanceAndUnwrap(GetType(Start_W_Domenie).Assembly.FullName, GetType(Start_W_Domenie).FullName))
         Finally
             AppDomain.Unload(_Domena)
         End Try
-    End Sub
+    End Function
 
-    ''' <summary>Ustal_Connection in the application domain without a database.</summary>
-    Public Class Start_Bez_Bazy
+    ''' <summary>The starts in another application domain, each on its own UI thread, which it ends.</summary>
+    Public Class Start_W_Domenie
         Inherits MarshalByRefObject
 
-        ''' <summary>The form's Tag and the message that the user was shown, split by '|'.</summary>
-        Public Function Ustal_Connection() As String
+        Private Shared Function Na_Watku_UI(_Funkcja As Func(Of String)) As String
             Dim _Wynik As String = ""
-            W_UI(Sub()
-                     Using _Form As New Form
-                         Dim _Komunikat As Func(Of String) = Odpowiedz_Komunikat("OK")
-                         Module_JK_Tabele.Ustal_Connection(_Form, True, "KB;KP", True)
-                         _Wynik = _Form.Tag & "|" & _Komunikat()
-                     End Using
-                 End Sub)
+            W_UI(Sub() _Wynik = _Funkcja())
             W_UI(AddressOf Application.ExitThread)
             Return _Wynik
+        End Function
+
+        ''' <summary>
+        ''' The description of the status window that a click on the bottom strip opens. Mono makes a
+        ''' module's fields when it compiles a method that reads one, so no code here names _Status.
+        ''' </summary>
+        Public Function Okno_Statusu() As String
+            Return Na_Watku_UI(Function()
+                                   Using _Form As Form1 = Pokaz_Form1()
+                                       _Form.TSSL_Status.PerformClick()
+                                       Dim _Okno As JK_Form_Status = Application.OpenForms.OfType(Of JK_Form_Status).Single
+                                       _Okno.Hide()
+                                       Return _Okno.RTB_Opis.Text
+                                   End Using
+                               End Function)
+        End Function
+
+        ''' <summary>Ustal_Connection without a database: the form's Tag and the message that the user was shown, split by '|'.</summary>
+        Public Function Ustal_Connection() As String
+            Return Na_Watku_UI(Function()
+                                   Using _Form As New Form
+                                       Dim _Komunikat As Func(Of String) = Odpowiedz_Komunikat("OK")
+                                       Module_JK_Tabele.Ustal_Connection(_Form, True, "KB;KP", True)
+                                       Return _Form.Tag & "|" & _Komunikat()
+                                   End Using
+                               End Function)
         End Function
 
     End Class
