@@ -63,11 +63,19 @@ Public Class Testy_Import
                                                f.Button_Dodaj.PerformClick()
                                                f.DataGridView1.Rows(0).Selected = True
                                                f.Button_Usun.PerformClick()
+                                               ' Hurtowa 1 becomes Zakupu + 10% where it is under Nowa cena: GR-200 (25 < 26), not GR-100 (13.20 > 13).
+                                               f.ComboBox_Wyliczana.Text = "Hurtowa 1"
+                                               f.ComboBox_Dzialnie.Text = "zmiana o procent % ceny bazowej"
+                                               f.ComboBox_Bazowa.Text = "Zakupu"
+                                               f.ComboBox_Kiedy.Text = "wyliczana jest niższa od ceny kontrolnej"
+                                               f.ComboBox_Kontrolna.Text = "Nowa cena"
+                                               f.Button_Dodaj.PerformClick()
                                                f.Button_Zapisz.PerformClick()
                                            End Sub)
                      _Form.Button_Zapisz.PerformClick()
                      Assert.Equal({"Zakupu,Detaliczna,Hurtowa 1,Hurtowa 2,Nowa cena", "PLN,EUR,USD"}, _Listy)
-                     Assert.Equal({"GR-100 2 20.3500 85.00 45.95 EUR", "GR-100 3 13.2000 32.00 24.24 PLN"}, Ceny("Twr_Kod = 'GR-100' AND TwC_TwCNumer IN (2, 3)"))
+                     Assert.Equal({"GR-100 2 20.3500 85.00 45.95 EUR", "GR-100 3 13.2000 32.00 24.24 PLN", "GR-200 2 36.3000 65.00 39.39 PLN", "GR-200 3 22.0000 25.00 20.00 PLN"},
+                                  Ceny("Twr_Kod IN ('GR-100', 'GR-200') AND TwC_TwCNumer IN (2, 3)"))
 
                      ' The second time the window is closed with its close box, without "Zapisz": nothing is imported.
                      Przywroc_Baze()
