@@ -43,6 +43,9 @@ Partial Public Class Form1
     Private Shared Function Liczba_Sql(_Wartosc As Object) As String
         Dim _Tekst As String = _Wartosc.ToString.Replace(",", ".")
         Dim _Liczba As Double
+        If _Tekst.Trim = "" Then
+            Return "0"
+        End If
         If Double.TryParse(_Tekst, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, _Liczba) Then
             Return _Tekst
         End If

@@ -102,6 +102,8 @@ Public Class Testy_Import
                      _Form.RB_KNT_NIP.Checked = True
                      _Form.Button_Zapisz.PerformClick()
                      DataTable_CENY.Rows(2)("Rabat_Cena") = 2.5
+                     ' An empty E_SklepRabat cell is saved as 0.
+                     DataTable_CENY.Rows(2)("RabatISklep") = DBNull.Value
                      _Form.Button_Zapisz.PerformClick()
                  End Using
              End Sub)
