@@ -155,6 +155,14 @@ Partial Public Class Form1
         JK_Powiedz(False)
         JK_Progres_Ukryj(JK_Progres)
     End Sub
+    Private Shared Function Pole_Csv(_Tekst As String) As String
+        ' A field holding the separator, a quote or a line break is quoted, its quotes doubled.
+        If _Tekst.IndexOfAny({";"c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then
+            Return _Tekst
+        End If
+        Return """" & _Tekst.Replace("""", """""") & """"
+    End Function
+
     Private Sub Eksportuj_Rabaty()
         Dim Towary As New DataTable
         ' If no type option is checked, Towary stays an empty table and the file name stays empty,
@@ -227,10 +235,10 @@ Partial Public Class Form1
             ' A code that looks numeric gets a leading apostrophe so a spreadsheet keeps it as
             ' text and does not drop leading zeros or reformat it; "00123" is written as "'00123".
             ' GR_KNT gets the same treatment, so a numeric NIP also stays text.
-            csv_tresc &= (IIf(IsNumeric(row("KOD").ToString.Trim), "'", "") & row("KOD").ToString.Trim & ";") &
-                (IIf(IsNumeric(row("GR_KNT").ToString.Trim), "'", "") & row("GR_KNT").ToString.Trim & ";") &
+            csv_tresc &= (IIf(IsNumeric(row("KOD").ToString.Trim), "'", "") & Pole_Csv(row("KOD").ToString.Trim) & ";") &
+                (IIf(IsNumeric(row("GR_KNT").ToString.Trim), "'", "") & Pole_Csv(row("GR_KNT").ToString.Trim) & ";") &
                  row("Wartość").ToString.Replace(".", ",") & ";" &
-                 row("Uwagi").ToString.Trim & ";" &
+                 Pole_Csv(row("Uwagi").ToString.Trim) & ";" &
                  row("Waluta").ToString.Trim & ";" &
                  row("E_SklepRabat").ToString.Replace(".", ",") & ";" &
                     IIf(Format(row("Rab_DataOd"), "yyyy-MM-dd") = "1900-01-01" Or Format(row("Rab_DataOd"), "yyyy-MM-dd") = "2999-12-31", "", Format(row("Rab_DataOd"), "yyyy-MM-dd")) & ";" &
