@@ -8,13 +8,10 @@ Partial Public Class Form1
         DataGridView1.ClearSelection()
         DataGridView1.Refresh()
 
-        Dim Zakres As String = "Twr_Kod"
-        Zakres = ComboBox_Odszukaj.SelectedValue  'Twr_Towid
+        Dim Zakres As String = ComboBox_Odszukaj.SelectedValue
 
 
         Dim Ilość As Integer = 0
-
-        Dim Ilosc_dobrych_dni As Integer = 0
 
         Dim tabela As New DataTable
 

@@ -253,8 +253,6 @@ Partial Public Class Form1
         Next
 
 
-        Dim pom_csv_tresc As String = csv_tresc
-
         SaveFileDialog1.FileName = pom_plik
 
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then

@@ -57,9 +57,7 @@ Partial Public Class Form1
         DataGridView1.ClearSelection()
         DataGridView1.Refresh()
 
-        Dim _Opis_Do_Zapisu As String = "Twr_Kod"
-
-        _Opis_Do_Zapisu = ComboBox_Odszukaj.SelectedValue
+        Dim _Opis_Do_Zapisu As String = ComboBox_Odszukaj.SelectedValue
 
         Dim Czy_Blad As Boolean = False
         Dim Czy_Bledy_Krytyczne As Boolean = False

@@ -62,7 +62,6 @@ Partial Public Class Form1
     Public WithEvents Button_Kasuj_Rabaty As Button
     Friend WithEvents ComboBox_Odszukaj As ComboBox
 
-    Private _load As Boolean = True
     ''' <summary>
     ''' Field initializers run before the body of New, so Form2 is built even when the constructor
     ''' then calls End.
