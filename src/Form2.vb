@@ -115,46 +115,46 @@ Public Class Form2
     Private Sub Button_Dodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Dodaj.Click
 
 
-        Dim Rows As Integer
+        Dim Wiersz As Integer
 
         ' The same strings pick what gets recorded. An unmatched operation adds no row.
         Select Case ComboBox_Dzialnie.Text
             Case "zmiana o procent % ceny bazowej"
                 ' Add(1) returns the index of the row just added.
-                Rows = DataGridView1.Rows.Add(1)
-                DataGridView1.Rows(Rows).Cells("Column1").Value = ComboBox_Wyliczana.Text
+                Wiersz = DataGridView1.Rows.Add(1)
+                DataGridView1.Rows(Wiersz).Cells("Column1").Value = ComboBox_Wyliczana.Text
                 ' Parts are joined with " ; " as display text. Anything reading the grid has to
                 ' split on that same separator.
-                DataGridView1.Rows(Rows).Cells("Column2").Value = ComboBox_Dzialnie.Text + " ; " + Me.ComboBox_Kiedy.Text + " ; " + Me.ComboBox_Kontrolna.Text
+                DataGridView1.Rows(Wiersz).Cells("Column2").Value = ComboBox_Dzialnie.Text + " ; " + Me.ComboBox_Kiedy.Text + " ; " + Me.ComboBox_Kontrolna.Text
                 ' For example, 12.5 becomes "12.5000%". The decimal separator follows the current
                 ' culture.
-                DataGridView1.Rows(Rows).Cells("Column3").Value = ComboBox_Bazowa.Text + " ; " + Format(NumericUpDown1.Value, "########0.0000") + "%"
+                DataGridView1.Rows(Wiersz).Cells("Column3").Value = ComboBox_Bazowa.Text + " ; " + Format(NumericUpDown1.Value, "########0.0000") + "%"
             Case "zmiana o kwotę ceny bazowej"
-                Rows = DataGridView1.Rows.Add(1)
-                DataGridView1.Rows(Rows).Cells("Column1").Value = ComboBox_Wyliczana.Text
-                DataGridView1.Rows(Rows).Cells("Column2").Value = ComboBox_Dzialnie.Text + " ; " + Me.ComboBox_Kiedy.Text + " ; " + Me.ComboBox_Kontrolna.Text
-                DataGridView1.Rows(Rows).Cells("Column3").Value = ComboBox_Bazowa.Text + " ; " + Format(NumericUpDown1.Value, "########0.0000")
+                Wiersz = DataGridView1.Rows.Add(1)
+                DataGridView1.Rows(Wiersz).Cells("Column1").Value = ComboBox_Wyliczana.Text
+                DataGridView1.Rows(Wiersz).Cells("Column2").Value = ComboBox_Dzialnie.Text + " ; " + Me.ComboBox_Kiedy.Text + " ; " + Me.ComboBox_Kontrolna.Text
+                DataGridView1.Rows(Wiersz).Cells("Column3").Value = ComboBox_Bazowa.Text + " ; " + Format(NumericUpDown1.Value, "########0.0000")
             Case "zmiana o procent %"
-                Rows = DataGridView1.Rows.Add(1)
-                DataGridView1.Rows(Rows).Cells("Column1").Value = ComboBox_Wyliczana.Text
-                DataGridView1.Rows(Rows).Cells("Column2").Value = ComboBox_Dzialnie.Text
-                DataGridView1.Rows(Rows).Cells("Column3").Value = Format(NumericUpDown1.Value, "########0.0000") + "%"
+                Wiersz = DataGridView1.Rows.Add(1)
+                DataGridView1.Rows(Wiersz).Cells("Column1").Value = ComboBox_Wyliczana.Text
+                DataGridView1.Rows(Wiersz).Cells("Column2").Value = ComboBox_Dzialnie.Text
+                DataGridView1.Rows(Wiersz).Cells("Column3").Value = Format(NumericUpDown1.Value, "########0.0000") + "%"
             Case "zmiana o kwotę"
-                Rows = DataGridView1.Rows.Add(1)
-                DataGridView1.Rows(Rows).Cells("Column1").Value = ComboBox_Wyliczana.Text
-                DataGridView1.Rows(Rows).Cells("Column2").Value = ComboBox_Dzialnie.Text
-                DataGridView1.Rows(Rows).Cells("Column3").Value = Format(NumericUpDown1.Value, "########0.0000")
+                Wiersz = DataGridView1.Rows.Add(1)
+                DataGridView1.Rows(Wiersz).Cells("Column1").Value = ComboBox_Wyliczana.Text
+                DataGridView1.Rows(Wiersz).Cells("Column2").Value = ComboBox_Dzialnie.Text
+                DataGridView1.Rows(Wiersz).Cells("Column3").Value = Format(NumericUpDown1.Value, "########0.0000")
             Case "zmiana o marżę ceny bazowej"
-                Rows = DataGridView1.Rows.Add(1)
-                DataGridView1.Rows(Rows).Cells("Column1").Value = ComboBox_Wyliczana.Text
-                DataGridView1.Rows(Rows).Cells("Column2").Value = ComboBox_Dzialnie.Text + " ; " + Me.ComboBox_Kiedy.Text + " ; " + Me.ComboBox_Kontrolna.Text
-                DataGridView1.Rows(Rows).Cells("Column3").Value = ComboBox_Bazowa.Text + " ; " + Format(NumericUpDown1.Value, "########0.0000")
+                Wiersz = DataGridView1.Rows.Add(1)
+                DataGridView1.Rows(Wiersz).Cells("Column1").Value = ComboBox_Wyliczana.Text
+                DataGridView1.Rows(Wiersz).Cells("Column2").Value = ComboBox_Dzialnie.Text + " ; " + Me.ComboBox_Kiedy.Text + " ; " + Me.ComboBox_Kontrolna.Text
+                DataGridView1.Rows(Wiersz).Cells("Column3").Value = ComboBox_Bazowa.Text + " ; " + Format(NumericUpDown1.Value, "########0.0000")
             Case "ustaw walutę"
-                Rows = DataGridView1.Rows.Add(1)
-                DataGridView1.Rows(Rows).Cells("Column1").Value = ComboBox_Wyliczana.Text
-                DataGridView1.Rows(Rows).Cells("Column2").Value = ComboBox_Dzialnie.Text
+                Wiersz = DataGridView1.Rows.Add(1)
+                DataGridView1.Rows(Wiersz).Cells("Column1").Value = ComboBox_Wyliczana.Text
+                DataGridView1.Rows(Wiersz).Cells("Column2").Value = ComboBox_Dzialnie.Text
                 ' This stores the currency symbol shown in the combo, not WNa_WNaID.
-                DataGridView1.Rows(Rows).Cells("Column3").Value = ComboBox_Waluta.Text
+                DataGridView1.Rows(Wiersz).Cells("Column3").Value = ComboBox_Waluta.Text
             Case Else
         End Select
 
