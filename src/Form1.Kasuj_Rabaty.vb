@@ -170,12 +170,12 @@ Partial Public Class Form1
                         tabela = Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked, " knt_kod = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "") & "'"), "", False, 0)
 
                         If tabela.Rows.Count > 0 Then
-                            Dim IdGrupyKontrahenta As Integer = tabela.Rows(0)("knt_kntID")
+                            Dim IdKontrahenta As Integer = tabela.Rows(0)("knt_kntID")
 
                             tabela = Tabela_Select("Twr_TwrID", "cdn.Towary", "CDN.Towary." & Zakres & " = N'" & row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim & "'", "", False, 0)
 
                             If tabela.Rows.Count > 0 Then
-                                If Tabela_WykonajPolecenie("delete from cdn.rabaty where Rab_Typ = 6 and Rab_TwrId = " & tabela.Rows(0)("Twr_TwrID") & " and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & IdGrupyKontrahenta & " and Rab_Waluta = '' ", False, 0) Then
+                                If Tabela_WykonajPolecenie("delete from cdn.rabaty where Rab_Typ = 6 and Rab_TwrId = " & tabela.Rows(0)("Twr_TwrID") & " and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & IdKontrahenta & " and Rab_Waluta = '' ", False, 0) Then
                                     Call Koloruj_Cele(row)
                                 End If
                             Else

@@ -33,7 +33,7 @@ Imports JK_Bibliotekax_4.Module_Form_Status_Log_Sql
 Partial Public Class Form1
     Inherits JK_Bibliotekax_4.Form_Pusta
 
-#Region "Procedury     -    Dodatkowe Formatowanie DataGridView"
+#Region "Procedury     -    Zapis cen i rabatów"
 
     Private Shared Function Tekst_Sql(_Wartosc As Object) As String
         Dim _Tekst As String = _Wartosc & ""
@@ -62,7 +62,7 @@ Partial Public Class Form1
         Dim Czy_Blad As Boolean = False
         Dim Czy_Bledy_Krytyczne As Boolean = False
 
-        Dim I1 As Integer = 0
+        Dim Ilość As Integer = 0
 
         Dim Tablica_do_Select As New Data.DataTable
 
@@ -607,7 +607,7 @@ Partial Public Class Form1
                 JK_Bibliotekax_4.Module_JK_Funkcje.oo()
 
             Else
-                'RB_Cele.Checked
+                'RB_Rabaty.Checked
 
                 If _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim <> "" Or _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim <> "" Then
 
@@ -785,16 +785,16 @@ Partial Public Class Form1
                         Tablica_do_Select = JK_Bibliotekax_4.Module_JK_Tabele.Tabela_Select("knt_kntID", "cdn.Kontrahenci", IIf(RB_KNT_Kod.Checked = True, " knt_kod = N'" & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim & "'", " Knt_Nip = N'" & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim.Replace(" ", "").Replace("-", "") & "'"), "", False, 0)
 
                         If Tablica_do_Select.Rows.Count > 0 Then
-                            Dim _numer_Gru_Knt As Integer = Tablica_do_Select.Rows(0).Item("knt_kntID")
+                            Dim _numer_Knt As Integer = Tablica_do_Select.Rows(0).Item("knt_kntID")
 
                             Tablica_do_Select = JK_Bibliotekax_4.Module_JK_Tabele.Tabela_Select("Twr_TwrID", "cdn.Towary", "CDN.Towary." & _Opis_Do_Zapisu & " = N'" & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim & "'", "", False, 0)
 
                             If Tablica_do_Select.Rows.Count > 0 Then
 
-                                If JK_Bibliotekax_4.Module_JK_Tabele.Tabela_WykonajPolecenie("update cdn.rabaty set Rab_DataOd = '" & Tekst_Sql(IIf((_row.Cells("Data_Od").Value & "").ToString.Trim = "", "1900-01-01", _row.Cells("Data_Od").Value)) & "', Rab_DataDo = '" & Tekst_Sql(IIf((_row.Cells("Data_Do").Value & "").ToString.Trim = "", "2999-12-31", _row.Cells("Data_Do").Value)) & "', Rab_Rabat = " & Liczba_Sql(_row.Cells("Rabat_Cena").Value) & " , Rab_RabatISklep = " & Liczba_Sql(_row.Cells("RabatISklep").Value) & " , Rab_Opis = N'" & _row.Cells("Opis").Value.ToString.Trim.Replace("'", "''") & "' where Rab_Typ = 6 and Rab_TwrId = " & Tablica_do_Select.Rows(0).Item("Twr_TwrID") & " and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & _numer_Gru_Knt & " and Rab_Waluta = '' ", False, 0) = 0 Then
+                                If JK_Bibliotekax_4.Module_JK_Tabele.Tabela_WykonajPolecenie("update cdn.rabaty set Rab_DataOd = '" & Tekst_Sql(IIf((_row.Cells("Data_Od").Value & "").ToString.Trim = "", "1900-01-01", _row.Cells("Data_Od").Value)) & "', Rab_DataDo = '" & Tekst_Sql(IIf((_row.Cells("Data_Do").Value & "").ToString.Trim = "", "2999-12-31", _row.Cells("Data_Do").Value)) & "', Rab_Rabat = " & Liczba_Sql(_row.Cells("Rabat_Cena").Value) & " , Rab_RabatISklep = " & Liczba_Sql(_row.Cells("RabatISklep").Value) & " , Rab_Opis = N'" & _row.Cells("Opis").Value.ToString.Trim.Replace("'", "''") & "' where Rab_Typ = 6 and Rab_TwrId = " & Tablica_do_Select.Rows(0).Item("Twr_TwrID") & " and Rab_PodmiotTyp = 1 and Rab_PodmiotId = " & _numer_Knt & " and Rab_Waluta = '' ", False, 0) = 0 Then
 
                                     If JK_Bibliotekax_4.Module_JK_Tabele.Tabela_Insert("cdn.Rabaty", " Rab_DataOd, Rab_DataDo, Rab_Typ, Rab_TypCenyNB, Rab_TwrId, Rab_PodmiotTyp, Rab_PodmiotId, Rab_Rabat, Rab_RabatISklep, Rab_Cena, Rab_Waluta, Rab_Opis",
-                                                                                        "'" & Tekst_Sql(IIf((_row.Cells("Data_Od").Value & "").ToString.Trim = "", "1900-01-01", _row.Cells("Data_Od").Value)) & "', '" & Tekst_Sql(IIf((_row.Cells("Data_Do").Value & "").ToString.Trim = "", "2999-12-31", _row.Cells("Data_Do").Value)) & "', 6,1," & Tablica_do_Select.Rows(0).Item("Twr_TwrID") & ",1," & _numer_Gru_Knt & "," & Liczba_Sql(_row.Cells("Rabat_Cena").Value) & "," & Liczba_Sql(_row.Cells("RabatISklep").Value) & ",0,''," & "'" & _row.Cells("Opis").Value.ToString.Trim.Replace("'", "''") & "'", "Rab_RabId", "Rab_RabId", False, 0) > 0 Then
+                                                                                        "'" & Tekst_Sql(IIf((_row.Cells("Data_Od").Value & "").ToString.Trim = "", "1900-01-01", _row.Cells("Data_Od").Value)) & "', '" & Tekst_Sql(IIf((_row.Cells("Data_Do").Value & "").ToString.Trim = "", "2999-12-31", _row.Cells("Data_Do").Value)) & "', 6,1," & Tablica_do_Select.Rows(0).Item("Twr_TwrID") & ",1," & _numer_Knt & "," & Liczba_Sql(_row.Cells("Rabat_Cena").Value) & "," & Liczba_Sql(_row.Cells("RabatISklep").Value) & ",0,''," & "'" & _row.Cells("Opis").Value.ToString.Trim.Replace("'", "''") & "'", "Rab_RabId", "Rab_RabId", False, 0) > 0 Then
                                         Koloruj_Cele(_row)
                                     End If
                                 Else
@@ -976,10 +976,10 @@ Partial Public Class Form1
 
             End If
 
-            I1 += 1
+            Ilość += 1
 
             If _Czy_Wersja_Demo = True Then
-                If I1 > 5 Then
+                If Ilość > 5 Then
                     JK_Komunikat(1, 20, "Uwaga", "Wersja demo pozwala zaktualizować |tylko 5 pierwszych pozycji towarowych!||Przerywam dalszy import.", "", 1, "", 0, True, -1, DialogResult.OK, -1, "", 0, Nothing)
                     JK_Czy_Demo()
                     Exit For
