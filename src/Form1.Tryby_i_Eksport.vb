@@ -271,8 +271,8 @@ Partial Public Class Form1
         If JK_Komunikat(_Tlo.Tlo_Czerwone, _Ikona.Ikona_Stop_64,
                                 "", "||Potwierdzam wykonanie kopii bazy przed uruchomieniem kasowania rabatów!||Brak potwierdzenia uniemożliwi skasowanie rabatów!",
                                 "Potwierdzam wykonanie kopii.",
-                                0, "", _Button_Ikona.Button_Usuń,
-                                True, -1, Windows.Forms.DialogResult.OK, -1, "", 0, Nothing) = JK_Komunikat_DialogResult_Enum.OK Then
+                                _Button_Ikona.Brak, "", _Button_Ikona.Button_Usuń,
+                                True, -1, Windows.Forms.DialogResult.OK, -1, "", _Button_Ikona.Brak, Nothing) = JK_Komunikat_DialogResult_Enum.OK Then
 
             JK_Progres_Pokaz_Center_Control(Me, JK_Progres, DataGridView1)
             JK_Powiedz(True)

@@ -69,7 +69,7 @@ Partial Public Class Form1
 #Region "Start Operacji"
 
         Form_Status_Dodaj_Opis("Rozpoczynam aktualizację cen / rabatów...", False, "", False, False)
-        Form_StatusTree_Opis_AddNew(0, "Rozpoczynam aktualizację cen / rabatów...", 0, -1, 17, False, 0, 0)
+        Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Info, "Rozpoczynam aktualizację cen / rabatów...", JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Info, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Domyslne, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0)
         TSL_Status_Ustaw_Ikone(My.Resources.Resources.STOPY_16x16, "Rozpoczynam aktualizację cen / rabatów...", False, False)
         Application.DoEvents()
 
@@ -135,7 +135,7 @@ Partial Public Class Form1
                                 If Not IsDBNull(_row.Cells(_Column.Index).Value) Then
 
                                     Form_Status_Dodaj_Opis("Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do & " - " & _Column.Name, False, "", False, False)
-                                    Form_StatusTree_Opis_AddNew(0, "Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do & " - " & _Column.Name, 0, -1, 14, False, 0, 0)
+                                    Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Info, "Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do & " - " & _Column.Name, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0, -1, 14, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Domyslne, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0)
                                     TSL_Status_Ustaw_Ikone(My.Resources.Resources.STOPY_16x16, "Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do & " - " & _Column.Name, False, False)
                                     LOG_Zapisz_do_LOGu("Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do & " - " & _Column.Name, "", "Ścieżka do plików LOG")
 
@@ -167,7 +167,7 @@ Partial Public Class Form1
                                                 'Błąd
 
                                                 Form_Status_Dodaj_Opis("#CBłąd obliczania marży => CDN.Towary." & _Opis_Do_Zapisu & " = '" & _row.Cells("__Kod__").Value, False, "", False, False)
-                                                Form_StatusTree_Opis_AddNew(1, "Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, 4, -1, 20, False, 1, 2)
+                                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Aktualizuję towar => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16, "Błąd obliczania marży => CDN.Towary." & _Opis_Do_Zapisu & " = '" & _row.Cells("__Kod__").Value)
                                                 Czy_Blad = True
 
@@ -180,7 +180,7 @@ Partial Public Class Form1
                                                 'Błąd
 
                                                 Form_Status_Dodaj_Opis("#CBłąd obliczania marży w 100 => CDN.Towary." & _Opis_Do_Zapisu & " = '" & _row.Cells("__Kod__").Value, False, "", False, False)
-                                                Form_StatusTree_Opis_AddNew(1, "Błąd obliczania marży w 100 => CDN.Towary." & _Opis_Do_Zapisu & " = '" & _row.Cells("__Kod__").Value, 4, -1, 20, False, 1, 2)
+                                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Błąd obliczania marży w 100 => CDN.Towary." & _Opis_Do_Zapisu & " = '" & _row.Cells("__Kod__").Value, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16, "Błąd obliczania marży w 100 => CDN.Towary." & _Opis_Do_Zapisu & " = '" & _row.Cells("__Kod__").Value)
                                                 Czy_Blad = True
 
@@ -595,7 +595,7 @@ Partial Public Class Form1
                             Else
 
                                 Form_Status_Dodaj_Opis("#PNie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(2, "Nie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, 4, -1, 20, False, 2, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Warning, "Nie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Tlo_Czerwone, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16, "Nie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, False, False)
                                 Czy_Bledy_Krytyczne = True
 
@@ -632,7 +632,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
                         End If
@@ -656,7 +656,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak kontrahenta: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak kontrahenta: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak kontrahenta: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak kontrahenta: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -689,7 +689,7 @@ Partial Public Class Form1
 
                             Else
                                 Form_Status_Dodaj_Opis("#CBrak grupy towarowej: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(1, "Brak grupy towarowej: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy towarowej: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy towarowej: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                                 Czy_Blad = True
 
@@ -697,7 +697,7 @@ Partial Public Class Form1
 
                         Else 'Else od grupy kontrahentów
                             Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -727,7 +727,7 @@ Partial Public Class Form1
 
                             Else
                                 Form_Status_Dodaj_Opis("#CBrak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(1, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                                 Czy_Blad = True
 
@@ -735,7 +735,7 @@ Partial Public Class Form1
 
                         Else 'Else od Grupy kontrahentów
                             Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -765,7 +765,7 @@ Partial Public Class Form1
 
                             Else
                                 Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                                 Czy_Blad = True
 
@@ -773,7 +773,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -803,7 +803,7 @@ Partial Public Class Form1
 
                             Else
                                 Form_Status_Dodaj_Opis("#CBrak towaru: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(1, "Brak towaru: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak towaru: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak towaru: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                                 Czy_Blad = True
 
@@ -811,7 +811,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak kontrahena: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak kontrahena: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak kontrahena: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak kontrahena: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -836,7 +836,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("GR_KNT").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -861,7 +861,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -886,7 +886,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -916,7 +916,7 @@ Partial Public Class Form1
 
                             Else
                                 Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                                 Czy_Blad = True
 
@@ -924,7 +924,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -955,7 +955,7 @@ Partial Public Class Form1
 
                             Else
                                 Form_Status_Dodaj_Opis("#CBrak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                                Form_StatusTree_Opis_AddNew(1, "Brak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                                Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak grupy kontrahentów: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                                 Czy_Blad = True
 
@@ -963,7 +963,7 @@ Partial Public Class Form1
 
                         Else
                             Form_Status_Dodaj_Opis("#CBrak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, "", False, False)
-                            Form_StatusTree_Opis_AddNew(1, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, 4, -1, 20, False, 1, 2)
+                            Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Error, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                             TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16_czerwone, "Brak towaru: " & _row.Cells("__Kod__").Value.ToString.Replace("'", "").Trim, False, False)
                             Czy_Blad = True
 
@@ -980,7 +980,7 @@ Partial Public Class Form1
 
             If _Czy_Wersja_Demo = True Then
                 If Ilość > 5 Then
-                    JK_Komunikat(1, 20, "Uwaga", "Wersja demo pozwala zaktualizować |tylko 5 pierwszych pozycji towarowych!||Przerywam dalszy import.", "", 1, "", 0, True, -1, DialogResult.OK, -1, "", 0, Nothing)
+                    JK_Komunikat(JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Brak, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Ikona.Uwaga, "Uwaga", "Wersja demo pozwala zaktualizować |tylko 5 pierwszych pozycji towarowych!||Przerywam dalszy import.", "", JK_Bibliotekax_4.JK_Funkcje_Graficzne._Button_Ikona.OK, "", JK_Bibliotekax_4.JK_Funkcje_Graficzne._Button_Ikona.Brak, True, -1, DialogResult.OK, -1, "", JK_Bibliotekax_4.JK_Funkcje_Graficzne._Button_Ikona.Brak, Nothing)
                     JK_Czy_Demo()
                     Exit For
                 End If
@@ -991,7 +991,7 @@ Partial Public Class Form1
 #Region "Zakończenie Operacji"
 
         Form_Status_Dodaj_Opis("Koniec aktualizacji cen / rabatów.", False, "", False, False)
-        Form_StatusTree_Opis_AddNew(0, "Koniec aktualizacji cen / rabatów.", 0, -1, 17, False, 0, 0)
+        Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Info, "Koniec aktualizacji cen / rabatów.", JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Info, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Domyslne, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0)
         If Czy_Blad = True Then
             TSL_Status_Ustaw_Ikone(My.Resources.Resources.META_CZERWONA_16x16, "Koniec aktualizacji cen / rabatów z błedami!", False, False)
         ElseIf Czy_Bledy_Krytyczne = True Then
