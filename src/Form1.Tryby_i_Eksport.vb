@@ -164,8 +164,8 @@ Partial Public Class Form1
     End Function
 
     Private Sub Eksportuj_Rabaty()
-        Dim Towary As New DataTable
-        ' If no type option is checked, Towary stays an empty table and the file name stays empty,
+        Dim Rabaty As New DataTable
+        ' If no type option is checked, Rabaty stays an empty table and the file name stays empty,
         ' so the result is a header line only.
         Dim pom_plik As String = ""
 
@@ -174,54 +174,54 @@ Partial Public Class Form1
             ' E_SklepRabat, Rab_DataOd, Rab_DataDo), using '' where a type has no code or group,
             ' so the loop below can read them the same way for every type. An empty currency is
             ' exported as PLN.
-            Towary = Tabela_Select("CDN.Grupy.Gru_Nazwa AS KOD, '' AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi,  CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID", "(CDN.Rabaty.Rab_Typ = 1) AND (CDN.Grupy.Gru_Typ = 31)", "Gru_Nazwa", False, 0)
+            Rabaty = Tabela_Select("CDN.Grupy.Gru_Nazwa AS KOD, '' AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi,  CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID", "(CDN.Rabaty.Rab_Typ = 1) AND (CDN.Grupy.Gru_Typ = 31)", "Gru_Nazwa", False, 0)
             pom_plik = "Rabaty_1.csv"
 
         ElseIf RB__2.Checked = True Then
             ' RB_KNT_Kod chooses whether GR_KNT holds the contractor code or the NIP; rows are
             ' still ordered by Knt_Kod either way.
-            Towary = Tabela_Select("'' AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp", "(CDN.Rabaty.Rab_Typ = 2) ", "Knt_Kod", False, 0)
+            Rabaty = Tabela_Select("'' AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp", "(CDN.Rabaty.Rab_Typ = 2) ", "Knt_Kod", False, 0)
             pom_plik = "Rabaty_2.csv"
 
         ElseIf RB__3.Checked = True Or RB__9.Checked = True Then
-            Towary = Tabela_Select("CDN.TwrGrupy.TwG_Kod AS KOD, CDN.Grupy.Gru_Nazwa AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID INNER JOIN CDN.TwrGrupy ON CDN.Rabaty.Rab_TwrId = CDN.TwrGrupy.TwG_GIDNumer", "(CDN.Grupy.Gru_Typ = 31) AND (CDN.TwrGrupy.TwG_GrOTyp = - 16) AND (CDN.TwrGrupy.TwG_GIDTyp = - 16) AND (CDN.Rabaty.Rab_Typ = 3)", "TwG_Kod, Gru_Nazwa", False, 0)
+            Rabaty = Tabela_Select("CDN.TwrGrupy.TwG_Kod AS KOD, CDN.Grupy.Gru_Nazwa AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID INNER JOIN CDN.TwrGrupy ON CDN.Rabaty.Rab_TwrId = CDN.TwrGrupy.TwG_GIDNumer", "(CDN.Grupy.Gru_Typ = 31) AND (CDN.TwrGrupy.TwG_GrOTyp = - 16) AND (CDN.TwrGrupy.TwG_GIDTyp = - 16) AND (CDN.Rabaty.Rab_Typ = 3)", "TwG_Kod, Gru_Nazwa", False, 0)
 
             ' RB__9 runs the same query as RB__3 and changes only the file name.
             pom_plik = "Rabaty_" & IIf(RB__3.Checked = True, "3", "9") & ".csv"
 
         ElseIf RB__4.Checked = True Then
-            Towary = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, CDN.Grupy.Gru_Nazwa AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Grupy.Gru_Typ = 31) AND (CDN.Rabaty.Rab_Typ = 4)", "Twr_Kod, Gru_Nazwa", False, 0)
+            Rabaty = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, CDN.Grupy.Gru_Nazwa AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Grupy.Gru_Typ = 31) AND (CDN.Rabaty.Rab_Typ = 4)", "Twr_Kod, Gru_Nazwa", False, 0)
             pom_plik = "Rabaty_4.csv"
 
         ElseIf RB__5.Checked = True Then
-            Towary = Tabela_Select("CDN.TwrGrupy.TwG_Kod AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp INNER JOIN CDN.TwrGrupy ON CDN.Rabaty.Rab_TwrId = CDN.TwrGrupy.TwG_GIDNumer", "(CDN.Rabaty.Rab_Typ = 5) AND (CDN.TwrGrupy.TwG_GIDTyp = - 16) AND (CDN.TwrGrupy.TwG_GrOTyp = - 16)", "TwG_Kod, Knt_Kod", False, 0)
+            Rabaty = Tabela_Select("CDN.TwrGrupy.TwG_Kod AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp INNER JOIN CDN.TwrGrupy ON CDN.Rabaty.Rab_TwrId = CDN.TwrGrupy.TwG_GIDNumer", "(CDN.Rabaty.Rab_Typ = 5) AND (CDN.TwrGrupy.TwG_GIDTyp = - 16) AND (CDN.TwrGrupy.TwG_GrOTyp = - 16)", "TwG_Kod, Knt_Kod", False, 0)
             pom_plik = "Rabaty_5.csv"
 
         ElseIf RB__6.Checked = True Or RB__10.Checked = True Then
-            Towary = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Rabaty.Rab_Typ = 6)", "Twr_Kod, Knt_Kod", False, 0)
+            Rabaty = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Rabaty.Rab_Typ = 6)", "Twr_Kod, Knt_Kod", False, 0)
             ' RB__10 runs the same query as RB__6 and changes only the file name.
             pom_plik = "Rabaty_" & IIf(RB__6.Checked = True, "6", "10") & ".csv"
 
         ElseIf RB__7.Checked = True Then
-            Towary = Tabela_Select("'' AS KOD, CDN.TwrGrupy.TwG_Kod AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.TwrGrupy ON CDN.Rabaty.Rab_TwrId = CDN.TwrGrupy.TwG_GIDNumer", "(CDN.Rabaty.Rab_Typ = 7) AND (CDN.TwrGrupy.TwG_GIDTyp = - 16) AND (CDN.TwrGrupy.TwG_GrOTyp = - 16)", "TwG_Kod", False, 0)
+            Rabaty = Tabela_Select("'' AS KOD, CDN.TwrGrupy.TwG_Kod AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.TwrGrupy ON CDN.Rabaty.Rab_TwrId = CDN.TwrGrupy.TwG_GIDNumer", "(CDN.Rabaty.Rab_Typ = 7) AND (CDN.TwrGrupy.TwG_GIDTyp = - 16) AND (CDN.TwrGrupy.TwG_GrOTyp = - 16)", "TwG_Kod", False, 0)
             pom_plik = "Rabaty_7.csv"
 
         ElseIf RB__8.Checked = True Then
-            Towary = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, '' AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Rabaty.Rab_Typ = 8)", "Twr_Kod", False, 0)
+            Rabaty = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, '' AS GR_KNT, CDN.Rabaty.Rab_Rabat AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Rabaty.Rab_Typ = 8)", "Twr_Kod", False, 0)
             pom_plik = "Rabaty_8.csv"
 
         ElseIf RB__11.Checked = True Then
             ' Types 11-13 export Rab_Cena under Wartość where the other types export Rab_Rabat,
             ' and they add Rab_TypCenyNB.
-            Towary = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, '' AS GR_KNT, CDN.Rabaty.Rab_Cena AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_TypCenyNB as TypCenyNB, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Rabaty.Rab_Typ = 11)", "Twr_Kod", False, 0)
+            Rabaty = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, '' AS GR_KNT, CDN.Rabaty.Rab_Cena AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_TypCenyNB as TypCenyNB, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Rabaty.Rab_Typ = 11)", "Twr_Kod", False, 0)
             pom_plik = "Rabaty_11.csv"
 
         ElseIf RB__12.Checked = True Then
-            Towary = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, CDN.Grupy.Gru_Nazwa AS GR_KNT, CDN.Rabaty.Rab_Cena AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_TypCenyNB as TypCenyNB, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Grupy.Gru_Typ = 31) AND (CDN.Rabaty.Rab_Typ = 12)", "Twr_Kod, Gru_Nazwa", False, 0)
+            Rabaty = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, CDN.Grupy.Gru_Nazwa AS GR_KNT, CDN.Rabaty.Rab_Cena AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_TypCenyNB as TypCenyNB, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Grupy ON CDN.Rabaty.Rab_PodmiotId = CDN.Grupy.Gru_GruID INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId", "(CDN.Grupy.Gru_Typ = 31) AND (CDN.Rabaty.Rab_Typ = 12)", "Twr_Kod, Gru_Nazwa", False, 0)
             pom_plik = "Rabaty_12.csv"
 
         ElseIf RB__13.Checked = True Then
-            Towary = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Cena AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_TypCenyNB as TypCenyNB, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp", "(CDN.Rabaty.Rab_Typ = 13)", "Twr_Kod, Knt_Kod", False, 0)
+            Rabaty = Tabela_Select("CDN.Towary.Twr_Kod AS KOD, " & IIf(RB_KNT_Kod.Checked, "CDN.Kontrahenci.Knt_Kod", "CDN.Kontrahenci.Knt_Nip") & " AS GR_KNT, CDN.Rabaty.Rab_Cena AS Wartość, CDN.Rabaty.Rab_Opis AS Uwagi, CASE WHEN Rab_Waluta = '' THEN 'PLN' ELSE Rab_Waluta END AS Waluta, CDN.Rabaty.Rab_RabatISklep AS E_SklepRabat, Rab_TypCenyNB as TypCenyNB, Rab_DataOd, Rab_DataDo", "CDN.Rabaty INNER JOIN CDN.Towary ON CDN.Rabaty.Rab_TwrId = CDN.Towary.Twr_TwrId INNER JOIN CDN.Kontrahenci ON CDN.Rabaty.Rab_PodmiotId = CDN.Kontrahenci.Knt_KntId AND CDN.Rabaty.Rab_PodmiotTyp = CDN.Kontrahenci.Knt_PodmiotTyp", "(CDN.Rabaty.Rab_Typ = 13)", "Twr_Kod, Knt_Kod", False, 0)
             pom_plik = "Rabaty_13.csv"
         End If
 
@@ -231,7 +231,7 @@ Partial Public Class Form1
         Dim csv_tresc As String = "KOD;GR_KNT;Wartość;Uwagi;Waluta;E_SklepRabat;Data_Od;Data_Do" & IIf(RB__11.Checked Or RB__12.Checked Or RB__13.Checked, ";TypNettoBrutto", "") & vbCrLf
 
 
-        For Each row As DataRow In Towary.Rows
+        For Each row As DataRow In Rabaty.Rows
             ' A code that looks numeric gets a leading apostrophe so a spreadsheet keeps it as
             ' text and does not drop leading zeros or reformat it; "00123" is written as "'00123".
             ' GR_KNT gets the same treatment, so a numeric NIP also stays text.
