@@ -60,7 +60,7 @@ Partial Public Class Form1
         Dim _Opis_Do_Zapisu As String = ComboBox_Odszukaj.SelectedValue
 
         Dim Czy_Blad As Boolean = False
-        Dim Czy_Bledy_Krytyczne As Boolean = False
+        Dim Czy_Ostrzezenia As Boolean = False
 
         Dim Ilość As Integer = 0
 
@@ -597,7 +597,7 @@ Partial Public Class Form1
                                 Form_Status_Dodaj_Opis("#PNie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, False, "", False, False)
                                 Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Warning, "Nie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_4, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Error, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Tlo_Czerwone, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_2)
                                 TSL_Status_Ustaw_Ikone(My.Resources.Resources.Uwaga_16x16, "Nie znalazłem towaru => CDN.Towary." & _Opis_Do_Zapisu & _Select_Przypadek_Od & _row.Cells("__Kod__").Value.ToString.Replace("'", "") & _Select_Przypadek_Do, False, False)
-                                Czy_Bledy_Krytyczne = True
+                                Czy_Ostrzezenia = True
 
                             End If
                         End If
@@ -994,7 +994,7 @@ Partial Public Class Form1
         Form_StatusTree_Opis_AddNew(JK_Bibliotekax_4.JK_TreeView._TN_Status.Ikona_Info, "Koniec aktualizacji cen / rabatów.", JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0, -1, JK_Bibliotekax_4.JK_Funkcje_Graficzne._TN_Image.Info, False, JK_Bibliotekax_4.JK_Funkcje_Graficzne._Tlo.Domyslne, JK_Bibliotekax_4.JK_TreeView._TN_Poziom.Poziom_0)
         If Czy_Blad = True Then
             TSL_Status_Ustaw_Ikone(My.Resources.Resources.META_CZERWONA_16x16, "Koniec aktualizacji cen / rabatów z błedami!", False, False)
-        ElseIf Czy_Bledy_Krytyczne = True Then
+        ElseIf Czy_Ostrzezenia = True Then
             TSL_Status_Ustaw_Ikone(My.Resources.Resources.META_Pomaranczowa_16x16, "Koniec aktualizacji cen / rabatów z ostrzeżeniami!", False, False)
         Else
             TSL_Status_Ustaw_Ikone(My.Resources.Resources.META_ZIELONA_16x16, "Koniec aktualizacji cen / rabatów.", False, False)
